@@ -154,8 +154,8 @@ Public Class frmMain
 
     Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If lvwItem Is Nothing Then Exit Sub
-        Dim MainFormH As Integer = Me.Height
-        Dim MainFormW As Integer = Me.Width
+        Dim MainFormH As Integer = Me.ClientSize.Height
+        Dim MainFormW As Integer = Me.ClientSize.Width
         Dim ColCount, MarginLeft As Integer
         Dim ColW As Double
 
