@@ -40,7 +40,7 @@ Public Class frmMain
             If Recurred = False Then
                 If MsgBox("无法保存配置. 这似乎是你的设备不支持自动旋转! 你想要重新尝试吗?                                                                                               ", MsgBoxStyle.YesNo, "错误   ") = MsgBoxResult.Yes Then
                     Dim RegTmp As RegistryKey = Registry.LocalMachine.OpenSubKey("Software", True)
-                    RegTmp.CreateSubKey("自动旋转        ")
+                    RegTmp.CreateSubKey("AutoRotation")
                     RegTmp.Close()
                     ' Passing True means this call will not ask to retry again.
                     SaveConfiguration(True)
