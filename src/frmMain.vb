@@ -121,6 +121,7 @@ Public Class frmMain
         Dim NewItem As New ListViewItem
 
         WindowTitleNew = InputBox("窗口标题        ", "新建项目    ")
+        If WindowTitleNew = "" Then Exit Sub
         If ValidateWindowTitleItemInList(WindowTitleNew, -1) Then
             NewItem.Text = WindowTitleNew
             NewItem.Checked = True
@@ -140,6 +141,7 @@ Public Class frmMain
         If lvwItem.Items.Count = 0 OrElse lvwItem.FocusedItem Is Nothing Then Exit Sub
         Dim WindowTitleNew As String
         WindowTitleNew = InputBox("窗口标题        ", "新建项目    ", lvwItem.FocusedItem.Text)
+        If WindowTitleNew = "" Then Exit Sub
         ' The edited item's own index is skipped, so keeping the same title passes.
         If ValidateWindowTitleItemInList(WindowTitleNew, lvwItem.FocusedItem.Index) Then
             lvwItem.FocusedItem.Text = WindowTitleNew

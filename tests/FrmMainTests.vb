@@ -100,13 +100,15 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub Edit_TakesNewOrOwnTitleAndRefusesAnotherItems()
+    Public Sub Edit_TakesNewOrOwnTitleKeepsItOnCancelAndRefusesAnotherItems()
         Store("Notes", "Mail")
         Answering(AddressOf Main.Show)
         Assert.Empty(Answering(AddressOf Main.btnItemEdit.PerformClick))
 
         Main.lvwItem.FocusedItem = Main.lvwItem.Items(0)
         Answering(AddressOf Main.btnItemEdit.PerformClick, Press(DialogResult.OK, "Memo"))
+        Assert.Equal({"Memo", "Mail"}, Listed(Main))
+        Answering(AddressOf Main.btnItemEdit.PerformClick)
         Assert.Equal({"Memo", "Mail"}, Listed(Main))
         Assert.Equal(1, Answering(AddressOf Main.btnItemEdit.PerformClick, Press(DialogResult.OK, "Memo")).Count)
 
