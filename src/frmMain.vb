@@ -177,9 +177,9 @@ Public Class frmMain
         btnHelp.Top = ColCount
 
         btnItemAdd.Left = 3
-        btnItemEdit.Left = btnItemAdd.Left + btnItemAdd.Width + MarginLeft
-        btnItemRemove.Left = btnItemEdit.Left + btnItemEdit.Width + MarginLeft
-        btnHelp.Left = btnItemRemove.Left + btnItemRemove.Width + MarginLeft
+        btnItemEdit.Left = btnItemAdd.Left + CInt(ColW) + MarginLeft
+        btnItemRemove.Left = btnItemEdit.Left + CInt(ColW) + MarginLeft
+        btnHelp.Left = btnItemRemove.Left + CInt(ColW) + MarginLeft
 
         btnItemAdd.Width = CInt(ColW)
         btnItemEdit.Width = CInt(ColW)
