@@ -158,33 +158,32 @@ Public Class frmMain
         If lvwItem Is Nothing Then Exit Sub
         Dim MainFormH As Integer = Me.ClientSize.Height
         Dim MainFormW As Integer = Me.ClientSize.Width
-        Dim ColCount, MarginLeft As Integer
-        Dim ColW As Double
+        Dim ButtonTop, MarginLeft As Integer
+        Dim ButtonW As Double
 
         lvwItem.Height = MainFormH - btnItemAdd.Height - 9
         lvwItem.Left = 3
         lvwItem.Width = MainFormW - 6
 
-        ColCount = lvwItem.Top + lvwItem.Height + 3
+        ButtonTop = lvwItem.Top + lvwItem.Height + 3
         MarginLeft = 3
 
-        ' Button width
-        ColW = (MainFormW - 6 - MarginLeft * 3) / 4
+        ButtonW = (MainFormW - 6 - MarginLeft * 3) / 4
 
-        btnItemAdd.Top = ColCount
-        btnItemEdit.Top = ColCount
-        btnItemRemove.Top = ColCount
-        btnHelp.Top = ColCount
+        btnItemAdd.Top = ButtonTop
+        btnItemEdit.Top = ButtonTop
+        btnItemRemove.Top = ButtonTop
+        btnHelp.Top = ButtonTop
 
-        btnItemAdd.Left = 3
-        btnItemEdit.Left = btnItemAdd.Left + CInt(ColW) + MarginLeft
-        btnItemRemove.Left = btnItemEdit.Left + CInt(ColW) + MarginLeft
-        btnHelp.Left = btnItemRemove.Left + CInt(ColW) + MarginLeft
+        btnItemAdd.Left = MarginLeft
+        btnItemEdit.Left = btnItemAdd.Left + CInt(ButtonW) + MarginLeft
+        btnItemRemove.Left = btnItemEdit.Left + CInt(ButtonW) + MarginLeft
+        btnHelp.Left = btnItemRemove.Left + CInt(ButtonW) + MarginLeft
 
-        btnItemAdd.Width = CInt(ColW)
-        btnItemEdit.Width = CInt(ColW)
-        btnItemRemove.Width = CInt(ColW)
-        btnHelp.Width = CInt(ColW)
+        btnItemAdd.Width = CInt(ButtonW)
+        btnItemEdit.Width = CInt(ButtonW)
+        btnItemRemove.Width = CInt(ButtonW)
+        btnHelp.Width = CInt(ButtonW)
     End Sub
 
     ''' <summary>
