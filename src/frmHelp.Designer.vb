@@ -20,17 +20,17 @@ Partial Class frmHelp
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.mainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
+        Me.mnuOk = New System.Windows.Forms.MenuItem()
         Me.lblHelp = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'mainMenu1
         '
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem1)
+        Me.mainMenu1.MenuItems.Add(Me.mnuOk)
         '
-        'MenuItem1
+        'mnuOk
         '
-        Me.MenuItem1.Text = "确定  "
+        Me.mnuOk.Text = "确定  "
         '
         'lblHelp
         '
@@ -58,7 +58,7 @@ Partial Class frmHelp
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOk As System.Windows.Forms.MenuItem
     Friend WithEvents lblHelp As System.Windows.Forms.Label
     Private mainMenu1 As System.Windows.Forms.MainMenu
 

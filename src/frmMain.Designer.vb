@@ -21,8 +21,8 @@ Partial Class frmMain
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMain))
         Me.mainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.mnuSave = New System.Windows.Forms.MenuItem()
+        Me.mnuExit = New System.Windows.Forms.MenuItem()
         Me.btnItemAdd = New System.Windows.Forms.Button()
         Me.btnItemRemove = New System.Windows.Forms.Button()
         Me.lvwItem = New System.Windows.Forms.ListView()
@@ -32,16 +32,16 @@ Partial Class frmMain
         '
         'mainMenu1
         '
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem1)
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem2)
+        Me.mainMenu1.MenuItems.Add(Me.mnuSave)
+        Me.mainMenu1.MenuItems.Add(Me.mnuExit)
         '
-        'MenuItem1
+        'mnuSave
         '
-        Me.MenuItem1.Text = "保存  "
+        Me.mnuSave.Text = "保存  "
         '
-        'MenuItem2
+        'mnuExit
         '
-        Me.MenuItem2.Text = "退出  "
+        Me.mnuExit.Text = "退出  "
         '
         'btnItemAdd
         '
@@ -111,8 +111,8 @@ Partial Class frmMain
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSave As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
     Friend WithEvents btnItemAdd As System.Windows.Forms.Button
     Friend WithEvents btnItemRemove As System.Windows.Forms.Button
     Friend WithEvents lvwItem As System.Windows.Forms.ListView

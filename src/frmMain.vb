@@ -8,7 +8,7 @@ Public Class frmMain
         LoadAutoRotationItemsToListView()
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         ExitApplication()
     End Sub
 
@@ -52,7 +52,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSave.Click
         SaveConfiguration()
     End Sub
 

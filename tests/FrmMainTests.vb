@@ -131,7 +131,7 @@ Public Class FrmMainTests
         Store("Notes", "Mail")
         Answering(AddressOf Main.Show)
         Main.lvwItem.Items(0).Checked = False
-        Answering(AddressOf Main.MenuItem1.PerformClick, Press(DialogResult.No))
+        Answering(AddressOf Main.mnuSave.PerformClick, Press(DialogResult.No))
         Assert.Equal({"[DISABLED]Notes", "Mail"}, Stored())
 
         Using Reloaded As New frmMain
@@ -148,9 +148,9 @@ Public Class FrmMainTests
         Dim Standard = Console.Out
         Console.SetOut(Output)
         Try
-            Answering(AddressOf Main.MenuItem1.PerformClick, Press(DialogResult.No))
+            Answering(AddressOf Main.mnuSave.PerformClick, Press(DialogResult.No))
             Assert.Equal("", Output.ToString())
-            Answering(AddressOf Main.MenuItem1.PerformClick, Press(DialogResult.Yes))
+            Answering(AddressOf Main.mnuSave.PerformClick, Press(DialogResult.Yes))
             Assert.Contains("&H101003C", Output.ToString())
         Finally
             Console.SetOut(Standard)
@@ -161,7 +161,7 @@ Public Class FrmMainTests
     Public Sub Save_WithoutKey_RetryCreatesTheKeyThatReloadShows()
         Answering(AddressOf Main.Show, Press(DialogResult.OK))
         Answering(AddressOf Main.btnItemAdd.PerformClick, Press(DialogResult.OK, "Notes"))
-        Answering(AddressOf Main.MenuItem1.PerformClick, Press(DialogResult.Yes), Press(DialogResult.No))
+        Answering(AddressOf Main.mnuSave.PerformClick, Press(DialogResult.Yes), Press(DialogResult.No))
         Assert.Equal({"Notes"}, Stored())
 
         Using Reloaded As New frmMain
@@ -207,7 +207,7 @@ Public Class FrmMainTests
         AddHandler Clicker.Tick, Sub()
                                      Ticks += 1
                                      Dim Started = Application.OpenForms.OfType(Of frmMain)().First()
-                                     If Ticks = 1 Then Started.MenuItem2.PerformClick() Else Started.Close()
+                                     If Ticks = 1 Then Started.mnuExit.PerformClick() Else Started.Close()
                                  End Sub
         Clicker.Start()
         modMain.Main()
