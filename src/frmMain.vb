@@ -175,15 +175,15 @@ Public Class frmMain
         btnItemRemove.Top = ButtonTop
         btnHelp.Top = ButtonTop
 
-        btnItemAdd.Left = MarginLeft
-        btnItemEdit.Left = btnItemAdd.Left + CInt(ButtonW) + MarginLeft
-        btnItemRemove.Left = btnItemEdit.Left + CInt(ButtonW) + MarginLeft
-        btnHelp.Left = btnItemRemove.Left + CInt(ButtonW) + MarginLeft
-
         btnItemAdd.Width = CInt(ButtonW)
         btnItemEdit.Width = CInt(ButtonW)
         btnItemRemove.Width = CInt(ButtonW)
         btnHelp.Width = CInt(ButtonW)
+
+        btnItemAdd.Left = MarginLeft
+        btnItemEdit.Left = btnItemAdd.Left + btnItemAdd.Width + MarginLeft
+        btnItemRemove.Left = btnItemEdit.Left + btnItemEdit.Width + MarginLeft
+        btnHelp.Left = btnItemRemove.Left + btnItemRemove.Width + MarginLeft
     End Sub
 
     ''' <summary>
